@@ -528,6 +528,8 @@ Public Class PredictorForm
                     .ActivationFunction = Predictor.enuActivationFunction.FUNC_EXP
             End Select
             .InitWeight = Convert.ToDouble(NumericUpDownInitialWeights.Value)
+            .LearningRate = Convert.ToDouble(NumericUpDownLearningRate.Value)
+            .Momentum = Convert.ToDouble(NumericUpDownMomentum.Value)
             .AutoScaleValues = CheckBoxScaleInputsAndOutputsValues.Checked
             .ErrorMinimumWeightsDelta = Convert.ToDouble(NumericUpDownMinimumWeightDelta.Value)
             ' The epoch limit ranges from 100 to 10,000,000.
@@ -1254,7 +1256,7 @@ Public Class PredictorForm
         ' The parameters form reads this shared location to place itself next to this window.
         PredictorXLManager.LocationParameterNetworkForm = New Point(Me.Location.X, Me.Location.Y)
         With frmParameterNetwork
-            .RichTextBoxParameter.Text = PredictorXLManager.ParameterNetwork
+            .RichTextBoxParameters.Text = PredictorXLManager.ParameterNetwork
             .ShowDialog()
         End With
 

@@ -435,8 +435,8 @@ L0:
         Dim DoubleArray(NCol, NRow) As Single
         For i1 = 0 To NRow
             For j1 = 0 To NCol
-                If IsNumeric((rng)(j1, i1)) Then ' Проверка данных
-                    DoubleArray(j1, i1) = CSng((rng)(j1, i1))
+                If IsNumeric((rng)(j1 + 1, i1 + 1)) Then ' Проверка данных
+                    DoubleArray(j1, i1) = CSng((rng)(j1 + 1, i1 + 1))
                 Else
                     ErrorDescriptorRange2ArraySingle = GetStringLanguageElement(78, "The field entered contains invalid datatypes!") 'Vvedennoe pole soderzhit nedopustimye tipy dannyh!
                     Range2ArraySingle = Nothing
@@ -549,7 +549,7 @@ L0:
                     ' The output keeps its top-left cell and column count and takes the input's
                     ' row count. With an input of 9 rows, C5:D7 becomes C5:D13.
                     If Len(StrInputI) > 0 Then
-                        StrAddress = .Range(StrOutI & "$" & StrInputI).Resize(RowsInput, ColumnOutput).Address(False, False)
+                        StrAddress = .Range(StrOutI & ":" & StrInputI).Resize(RowsInput, ColumnOutput).Address(False, False)
                     Else
                         StrAddress = .Range(StrOutI).Resize(RowsInput, ColumnOutput).Address(False, False)
                     End If
