@@ -22,6 +22,10 @@ Namespace AboutLibrary
             MinimizeBox = False
             StartPosition = FormStartPosition.CenterScreen
             ClientSize = New Size(360, 150)
+            Dim ok As New Button With {.Text = "OK", .Dock = DockStyle.Bottom, .DialogResult = DialogResult.OK}
+            Controls.Add(ok)
+            AcceptButton = ok
+            CancelButton = ok
         End Sub
 
         Protected Overrides Sub OnLoad(e As EventArgs)

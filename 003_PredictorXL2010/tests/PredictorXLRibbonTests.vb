@@ -1,0 +1,61 @@
+Imports System.Globalization
+Imports Microsoft.Office.Interop
+Imports PredictorXLLibrary
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public Class PredictorXLRibbonTests
+    Private ReadOnly mSettings As Global.PredictorXL2010.My.MySettings = Global.PredictorXL2010.My.MySettings.Default
+    Private ReadOnly mExcel As New Excel.Application
+
+    ''' <summary>
+    ''' The ribbon as the host starts it: the add-in started in a blank workbook and its ribbon loaded.
+    ''' </summary>
+    Private Function LoadedRibbon() As PredictorXL2010.PredictorXLRibbon
+        mExcel.Workbooks.Add()
+        ' The ribbon finds its language folders relative to the root folder, as the host works from there.
+        Environment.CurrentDirectory = "/"
+        Dim addIn As New PredictorXL2010.ThisAddIn()
+        addIn.Start(mExcel)
+        Dim ribbon As PredictorXL2010.PredictorXLRibbon = addIn.GetRibbons().OfType(Of PredictorXL2010.PredictorXLRibbon)().Single()
+        ribbon.RaiseLoad()
+        Return ribbon
+    End Function
+
+    <Fact>
+    Public Sub LoadListsEnglishAndSelectsTheSavedIndex()
+        mSettings.Reset()
+        Dim ribbon As PredictorXL2010.PredictorXLRibbon = LoadedRibbon()
+        Assert.Same(mExcel, MyExcelProperties.MyExcel)
+        Assert.Equal("English", ribbon.cboxLanguage.Items(0).Label)
+        Assert.Equal(New CultureInfo("en"), ribbon.cboxLanguage.Items(0).Tag)
+        Assert.Equal(0, ribbon.cboxLanguage.SelectedItemIndex)
+    End Sub
+
+    <Fact>
+    Public Sub ChoosingALanguageRetitlesTheWindowAndSavesTheChoice()
+        Dim ribbon As PredictorXL2010.PredictorXLRibbon = LoadedRibbon()
+        Using window As New PredictorForm()
+            window.Show()
+            Dim buttonNew As Control = window.Controls.Find("ButtonNew", True).Single()
+            buttonNew.Text = ""
+            mSettings.LanguageIndex = 1
+            mSettings.Language = New CultureInfo("de")
+            ribbon.cboxLanguage.ChooseItem(0)
+            Assert.Equal("New", buttonNew.Text)
+        End Using
+        mSettings.Reload()
+        Assert.Equal(0, mSettings.LanguageIndex)
+        Assert.Equal(New CultureInfo("en"), mSettings.Language)
+    End Sub
+
+    <Fact>
+    Public Sub StartOnTheRefusingLicenceOpensNoPredictorWindow()
+        Dim ribbon As PredictorXL2010.PredictorXLRibbon = LoadedRibbon()
+        Dim seen As List(Of String) = Answering(AddressOf ribbon.btnStartPredictorXL.PerformClick, "OK", "Cancel")
+        Assert.Equal(2, seen.Count)
+        Assert.Contains(PredictorXLManager.TextTrialExpired, seen(0))
+        Assert.Contains("Register", seen(1))
+        Assert.Empty(Application.OpenForms.OfType(Of PredictorForm)())
+    End Sub
+End Class

@@ -1,0 +1,33 @@
+Imports System.IO
+Imports Microsoft.Office.Interop
+Imports Microsoft.Office.Tools
+
+''' <summary>
+''' An example host: the part Excel and Office play for the add-ins, on a stand-in workbook.
+''' Start it with a CSV file to open, or none for a blank sheet.
+''' </summary>
+Module Program
+
+    <STAThread>
+    Sub Main(ByVal args As String())
+        Application.EnableVisualStyles()
+        Dim excel As New Excel.Application With {.Visible = True}
+        If args.Length > 0 Then
+            excel.Workbooks.Open(Path.GetFullPath(args(0)))
+        Else
+            excel.Workbooks.Add()
+        End If
+        ' The add-ins find their language folders from their assembly's CodeBase less "file:/", which on
+        ' Linux leaves a path relative to the root folder; so the host works from there, once the CSV
+        ' path above is absolute.
+        Environment.CurrentDirectory = "/"
+        Dim addIns As AddInBase() = {New PredictorXL2010.ThisAddIn()}
+        For Each addIn As AddInBase In addIns
+            addIn.Start(excel)
+        Next
+        Application.Run(New HostForm(excel, addIns))
+        For Each addIn As AddInBase In addIns
+            addIn.Stop()
+        Next
+    End Sub
+End Module
