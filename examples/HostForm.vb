@@ -13,7 +13,7 @@ Public Class HostForm
     Private Const SheetRows As Integer = 50, SheetColumns As Integer = 26
     Private ReadOnly mExcel As Excel.Application
     Private ReadOnly mRibbons As New List(Of RibbonBase)
-    Private ReadOnly mRibbonBar As New ToolStrip With {.Dock = DockStyle.Top, .GripStyle = ToolStripGripStyle.Hidden}
+    Private ReadOnly mRibbonBar As New ToolStrip With {.Dock = DockStyle.Top, .GripStyle = ToolStripGripStyle.Hidden, .LayoutStyle = ToolStripLayoutStyle.Flow}
     Private ReadOnly mGrid As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False, .RowHeadersWidth = 50}
 
     Public Sub New(ByVal excel As Excel.Application, ByVal addIns As IEnumerable(Of AddInBase))

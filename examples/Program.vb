@@ -21,7 +21,8 @@ Module Program
         ' Linux leaves a path relative to the root folder; so the host works from there, once the CSV
         ' path above is absolute.
         Environment.CurrentDirectory = "/"
-        Dim addIns As AddInBase() = {New PredictorXL2010.ThisAddIn()}
+        ' Every installed add-in is loaded, as Office loads them.
+        Dim addIns As AddInBase() = {New PredictorXL2010.ThisAddIn(), New NeuroXLPackage2010.ThisAddIn()}
         For Each addIn As AddInBase In addIns
             addIn.Start(excel)
         Next
