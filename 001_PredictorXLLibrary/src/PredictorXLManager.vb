@@ -115,14 +115,24 @@ Public Class PredictorXLManager
 
         ' The message texts must be loaded before any dialog below uses them.
         LoadAllConstantLanguage()
+        If Not CheckLicence() Then Exit Sub
 
+        Dim Predictor As New PredictorForm
+        Predictor.Show()
+
+    End Sub
+    ''' <summary>
+    ''' The licence check before a window opens, once the message texts are loaded. False when an
+    ''' expired trial went to registration instead.
+    ''' </summary>
+    Public Function CheckLicence() As Boolean
         Dim r As cReg = New cReg(GroupNameProduct)
-        ' An expired trial opens registration instead of the predictor window.
+        ' An expired trial opens registration instead of the window.
         If r.IsTrial Then
             If r.RestDays <= 0 Then
                 MsgBox(TextTrialExpired, MsgBoxStyle.Information, String.Empty)
                 RunRegistration()
-                Exit Sub
+                Return False
             Else
                 MsgBox(TextTrialPeriod & r.RestDays, MsgBoxStyle.Information, String.Empty)
             End If
@@ -130,16 +140,13 @@ Public Class PredictorXLManager
             If r.RestDays <= 0 Then
                 MsgBox(TextTrialExpired, MsgBoxStyle.Information, String.Empty)
                 RunRegistration()
-                Exit Sub
+                Return False
             Else
                 MsgBox(TextTrialPeriod & r.RestDays, MsgBoxStyle.Information, String.Empty)
             End If
         End If
-
-        Dim Predictor As New PredictorForm
-        Predictor.Show()
-
-    End Sub
+        Return True
+    End Function
     ''' <summary>
     ''' All exceptions are swallowed, so a failed update check never stops the caller.
     ''' </summary>

@@ -1,5 +1,4 @@
 Imports System.Globalization
-Imports EncryptData
 Imports PredictorXLLibrary
 
 ''' <summary>
@@ -32,20 +31,11 @@ Public Class ClassClusterizerXL
     End Property
 
     ''' <summary>
-    ''' The check of PredictorXLManager.RunManager: a trial, or a licence without the neural network
-    ''' options, has days left or goes to registration.
+    ''' The licence check of PredictorXLManager.RunManager, then the clusterizer window.
     ''' </summary>
     Public Sub RunClusterizerXL()
         PredictorXLManager.LoadAllConstantLanguage()
-        Dim r As New cReg(GroupNameProduct)
-        If r.IsTrial OrElse (r.AllowedOptions <> &H900 And r.AllowedOptions <> &H990) Then
-            If r.RestDays <= 0 Then
-                MsgBox(PredictorXLManager.TextTrialExpired, MsgBoxStyle.Information, String.Empty)
-                mManager.RunRegistration()
-                Exit Sub
-            End If
-            MsgBox(PredictorXLManager.TextTrialPeriod & r.RestDays, MsgBoxStyle.Information, String.Empty)
-        End If
+        If Not mManager.CheckLicence() Then Exit Sub
 
         Dim Clusterizer As New ClusterizerForm
         Clusterizer.Show()
