@@ -119,7 +119,7 @@ namespace NN_Lib_NET6
                 Layer* layer = (Layer*)Alloc(sizeof(Layer));
                 layer->neuronsCount = sizes[l + 1];
                 layer->inputsCount = sizes[l];
-                int weightsCount = layer->neuronsCount * (layer->inputsCount + 1);
+                int weightsCount = WeightsCount(layer);
                 layer->weights = (double*)Alloc(weightsCount * sizeof(double));
                 layer->previousChanges = (double*)Alloc(weightsCount * sizeof(double));
                 layer->outputs = (double*)Alloc(layer->neuronsCount * sizeof(double));
@@ -141,7 +141,7 @@ namespace NN_Lib_NET6
             for (int l = 0; l < layersCount; l++)
             {
                 Layer* layer = layers[l];
-                int weightsCount = layer->neuronsCount * (layer->inputsCount + 1);
+                int weightsCount = WeightsCount(layer);
                 for (int w = 0; w < weightsCount; w++)
                 {
                     layer->weights[w] = (random.NextDouble() * 2 - 1) * range;
@@ -250,7 +250,7 @@ namespace NN_Lib_NET6
             for (int l = 0; l < layersCount; l++)
             {
                 Layer* layer = layers[l];
-                double* layerInputs = l == 0 ? inputs : layers[l - 1]->outputs;
+                double* layerInputs = LayerInputs(l);
                 for (int n = 0; n < layer->neuronsCount; n++)
                 {
                     double* weights = layer->weights + n * (layer->inputsCount + 1);
@@ -286,7 +286,7 @@ namespace NN_Lib_NET6
             int column = 0;
             for (int l = 0; l < layersCount; l++)
             {
-                int weightsCount = layers[l]->neuronsCount * (layers[l]->inputsCount + 1);
+                int weightsCount = WeightsCount(layers[l]);
                 for (int w = 0; w < weightsCount; w++)
                 {
                     text.Append(layers[l]->weights[w].ToString("R", CultureInfo.InvariantCulture));
@@ -333,7 +333,7 @@ namespace NN_Lib_NET6
                 CommonSigmoidFuncsType = type;
                 for (int l = 0; l < layersCount; l++)
                 {
-                    int weightsCount = layers[l]->neuronsCount * (layers[l]->inputsCount + 1);
+                    int weightsCount = WeightsCount(layers[l]);
                     for (int w = 0; w < weightsCount; w++)
                     {
                         layers[l]->weights[w] = double.Parse(tokens[position++], CultureInfo.InvariantCulture);
@@ -353,7 +353,7 @@ namespace NN_Lib_NET6
             for (int l = 0; l < layersCount; l++)
             {
                 Layer* layer = layers[l];
-                double* layerInputs = l == 0 ? inputs : layers[l - 1]->outputs;
+                double* layerInputs = LayerInputs(l);
                 for (int n = 0; n < layer->neuronsCount; n++)
                 {
                     double* weights = layer->weights + n * (layer->inputsCount + 1);
@@ -366,6 +366,22 @@ namespace NN_Lib_NET6
                     layer->outputs[n] = Activate(SigmoidType(layer, n), sum);
                 }
             }
+        }
+
+        /// <summary>
+        /// Each neuron holds a weight for every input of its layer and a bias.
+        /// </summary>
+        private static unsafe int WeightsCount(Layer* layer)
+        {
+            return layer->neuronsCount * (layer->inputsCount + 1);
+        }
+
+        /// <summary>
+        /// The first layer reads the net's inputs, every other the outputs of the layer before it.
+        /// </summary>
+        private unsafe double* LayerInputs(int layerIndex)
+        {
+            return layerIndex == 0 ? inputs : layers[layerIndex - 1]->outputs;
         }
 
         private unsafe int SigmoidType(Layer* layer, int neuron)
