@@ -8,18 +8,8 @@ Public Class PredictorXLRibbonTests
     Private ReadOnly mSettings As Global.PredictorXL2010.My.MySettings = Global.PredictorXL2010.My.MySettings.Default
     Private ReadOnly mExcel As New Excel.Application
 
-    ''' <summary>
-    ''' The ribbon as the host starts it: the add-in started in a blank workbook and its ribbon loaded.
-    ''' </summary>
     Private Function LoadedRibbon() As PredictorXL2010.PredictorXLRibbon
-        mExcel.Workbooks.Add()
-        ' The ribbon finds its language folders relative to the root folder, as the host works from there.
-        Environment.CurrentDirectory = "/"
-        Dim addIn As New PredictorXL2010.ThisAddIn()
-        addIn.Start(mExcel)
-        Dim ribbon As PredictorXL2010.PredictorXLRibbon = addIn.GetRibbons().OfType(Of PredictorXL2010.PredictorXLRibbon)().Single()
-        ribbon.RaiseLoad()
-        Return ribbon
+        Return AddInHost.LoadedRibbon(Of PredictorXL2010.PredictorXLRibbon)(New PredictorXL2010.ThisAddIn(), mExcel)
     End Function
 
     <Fact>

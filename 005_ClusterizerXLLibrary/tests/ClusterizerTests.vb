@@ -54,19 +54,8 @@ End Class
 Public Class NeuroXLPackageRibbonTests
     Private ReadOnly mSettings As Global.NeuroXLPackage2010.My.MySettings = Global.NeuroXLPackage2010.My.MySettings.Default
 
-    ''' <summary>
-    ''' The ribbon as the host starts it: the add-in started in a blank workbook and its ribbon loaded.
-    ''' </summary>
     Private Shared Function LoadedRibbon() As NeuroXLPackage2010.NeuroXLPackageRibbon
-        Dim excel As New Excel.Application
-        excel.Workbooks.Add()
-        ' The ribbon finds its language folders relative to the root folder, as the host works from there.
-        Environment.CurrentDirectory = "/"
-        Dim addIn As New NeuroXLPackage2010.ThisAddIn()
-        addIn.Start(excel)
-        Dim ribbon As NeuroXLPackage2010.NeuroXLPackageRibbon = addIn.GetRibbons().OfType(Of NeuroXLPackage2010.NeuroXLPackageRibbon)().Single()
-        ribbon.RaiseLoad()
-        Return ribbon
+        Return AddInHost.LoadedRibbon(Of NeuroXLPackage2010.NeuroXLPackageRibbon)(New NeuroXLPackage2010.ThisAddIn(), New Excel.Application())
     End Function
 
     <Fact>
