@@ -10,6 +10,18 @@ Module Program
 
     <STAThread>
     Sub Main(ByVal args As String())
+        ' Office starts add-ins in an application domain of their own, where no program is the entry
+        ' assembly, so that My.Application.Info reads the add-in's own assembly; the host does the same.
+        Dim addInDomain As AppDomain = AppDomain.CreateDomain("AddIns")
+        addInDomain.SetData("args", args)
+        addInDomain.DoCallBack(AddressOf RunAddIns)
+    End Sub
+
+    ''' <summary>
+    ''' Opens the workbook, starts the add-ins, runs the host's window and stops the add-ins.
+    ''' </summary>
+    Private Sub RunAddIns()
+        Dim args As String() = CType(AppDomain.CurrentDomain.GetData("args"), String())
         Application.EnableVisualStyles()
         Dim excel As New Excel.Application With {.Visible = True}
         If args.Length > 0 Then
