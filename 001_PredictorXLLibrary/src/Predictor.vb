@@ -102,6 +102,7 @@ Public Class Predictor
         Do
             epoch += 1
             RaiseEvent EpochStart(epoch)
+            If mAbort Then Exit Do
             delta = 0
             For sample As Integer = 0 To mTrainingInputs.Length - 1
                 delta = Math.Max(delta, mNet.TrainSample(mTrainingInputs(sample), mTrainingOutputs(sample)))

@@ -40,6 +40,23 @@ Public Class PredictorFormTests
     End Sub
 
     <Fact>
+    Public Sub StopClickedAsAnEpochStartsTrainsNoFurtherEpoch()
+        TrainingSheet()
+        Using form As PredictorForm = OpenPredictor()
+            form.RefEditTrainingInputs.RefEditValue = "A1:B10"
+            form.RefEditTrainingOutputs.RefEditValue = "C1:C10"
+            form.NumericUpDownLimitOfEpochs.Value = 1000
+            form.ButtonNew.PerformClick()
+            Dim ended As New List(Of Long)
+            AddHandler PredictorXLManager.CPredictor.EpochStart, Sub(epoch) If epoch = 5 Then form.ButtonStartStop.PerformClick()
+            AddHandler PredictorXLManager.CPredictor.EpochEnd, Sub(epoch, delta) ended.Add(epoch)
+            form.ButtonStartStop.PerformClick()
+            Assert.Equal(4L, ended.Last())
+            Assert.StartsWith(ml.ml_string(56, "") & "4", form.lblEpochsError.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PredictRefusesInputsOfAnotherColumnCount()
         Dim sheet As Excel.Application = TrainingSheet()
         Using form As PredictorForm = TrainedPredictor()
