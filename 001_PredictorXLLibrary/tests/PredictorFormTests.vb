@@ -42,11 +42,7 @@ Public Class PredictorFormTests
     <Fact>
     Public Sub StopClickedAsAnEpochStartsTrainsNoFurtherEpoch()
         TrainingSheet()
-        Using form As PredictorForm = OpenPredictor()
-            form.RefEditTrainingInputs.RefEditValue = "A1:B10"
-            form.RefEditTrainingOutputs.RefEditValue = "C1:C10"
-            form.NumericUpDownLimitOfEpochs.Value = 1000
-            form.ButtonNew.PerformClick()
+        Using form As PredictorForm = NewNetworkPredictor()
             Dim ended As New List(Of Long)
             AddHandler PredictorXLManager.CPredictor.EpochStart, Sub(epoch) If epoch = 5 Then form.ButtonStartStop.PerformClick()
             AddHandler PredictorXLManager.CPredictor.EpochEnd, Sub(epoch, delta) ended.Add(epoch)

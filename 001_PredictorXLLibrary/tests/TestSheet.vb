@@ -42,14 +42,22 @@ Public Module TestSheet
     End Function
 
     ''' <summary>
-    ''' The predictor window after New and Start on TrainingSheet's ranges, 1000 epochs at most.
+    ''' The predictor window after New on TrainingSheet's ranges, 1000 epochs at most.
     ''' </summary>
-    Public Function TrainedPredictor() As PredictorForm
+    Public Function NewNetworkPredictor() As PredictorForm
         Dim form As PredictorForm = OpenPredictor()
         form.RefEditTrainingInputs.RefEditValue = "A1:B10"
         form.RefEditTrainingOutputs.RefEditValue = "C1:C10"
         form.NumericUpDownLimitOfEpochs.Value = 1000
         form.ButtonNew.PerformClick()
+        Return form
+    End Function
+
+    ''' <summary>
+    ''' The predictor window after New and Start on TrainingSheet's ranges.
+    ''' </summary>
+    Public Function TrainedPredictor() As PredictorForm
+        Dim form As PredictorForm = NewNetworkPredictor()
         form.ButtonStartStop.PerformClick()
         Return form
     End Function
