@@ -64,7 +64,7 @@ Public Class PredictorForm
 
             'help setting
             Dim helpPath As String = System.IO.Path.Combine(
-                      System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase),
+                      System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location),
                                                                   "Manual.chm")
             ' The help file is expected beside the executing assembly under the name Manual.chm.
             Me.HelpProvider.HelpNamespace = helpPath
@@ -201,7 +201,7 @@ Public Class PredictorForm
     Private Sub ReleaseEvents()
         RemoveHandler RefEditTrainingInputs.MyRefEditGotFocus, AddressOf RefEditTrainingInputs_GotFocus
         RemoveHandler RefEditTrainingOutputs.MyRefEditGotFocus, AddressOf RefEditTrainingOutputs_GotFocus
-        RemoveHandler RefEditTrainingInputs.MyRefEditGotFocus, AddressOf EnableDisableNew
+        RemoveHandler RefEditTrainingInputs.MyRefEditTextChanged, AddressOf EnableDisableNew
         RemoveHandler RefEditTrainingOutputs.MyRefEditTextChanged, AddressOf EnableDisableNew
         RemoveHandler RefEditPredictionInputs.MyRefEditGotFocus, AddressOf RefEditPredictionInputs_GotFocus
         RemoveHandler RefEditPredictionOutputs.MyRefEditGotFocus, AddressOf RefEditPredictionOutputs_GotFocus
@@ -475,9 +475,10 @@ Public Class PredictorForm
         'configure neural network parameters
         ConfigureNeuralNetwork()
 
+        ' The real outputs replace the curves of an earlier network even while the chart is hidden, so
+        ' the predicted curve drawn during training is always the second one.
+        DrawPredictorChart(PredictorChart, PredictorXLManager.CPredictor.mOutputsTraningNotMasshab)
         If CheckBoxShowLeatningProcess.Checked Then
-            'draw real outputs
-            DrawPredictorChart(PredictorChart, PredictorXLManager.CPredictor.mOutputsTraningNotMasshab)
             PredictorChart.Refresh()
             ' The redraw counter restarts, so the first predicted curve appears after a full chart
             ' interval.
@@ -574,7 +575,7 @@ Public Class PredictorForm
         Try
             ZerosNumber = ""
             'get decimal value as string
-            valueStr = Value.ToString.Split(CChar(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator))(1)
+            valueStr = Value.ToString.Split(CChar(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator))(1)
 
             For i = valueStr.Length - 1 To 1 Step -1
                 If valueStr(i) <> "0" Then

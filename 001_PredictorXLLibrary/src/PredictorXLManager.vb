@@ -376,9 +376,9 @@ Public Class PredictorXLManager
         Dim i As Long
         Dim NRows, NColumns As Long
 
-        ' In R1C1 mode the conversion drops any sheet prefix, so SheetName then falls back to the
-        ' active sheet.
-        Reference = ConvertR1C1toA1(app, Reference)
+        ' Only the cells are converted from R1C1, as the conversion drops a sheet prefix; the prefix
+        ' is kept in front of them.
+        Reference = Left(Reference, InStr(Reference, "!")) & ConvertR1C1toA1(app, Mid(Reference, InStr(Reference, "!") + 1))
 
         i = InStr(Reference, "!", CompareMethod.Text)
         If i > 0 Then

@@ -40,11 +40,15 @@ Public Class PredictorXLManagerTests
     End Sub
 
     <Fact>
-    Public Sub ConvertR1C1toA1ConvertsOnlyInR1C1Style()
+    Public Sub R1C1ReferencesConvertOnlyInR1C1StyleAndKeepTheirSheet()
         Dim sheet As Excel.Application = NewSheet()
         Assert.Equal("R2C1:R10C3", PredictorXLManager.ConvertR1C1toA1(sheet, "R2C1:R10C3"))
         sheet.ReferenceStyle = Excel.XlReferenceStyle.xlR1C1
         Assert.Equal("$A$2:$C$10", PredictorXLManager.ConvertR1C1toA1(sheet, "Sheet1!R2C1:R10C3"))
+        sheet.ActiveWorkbook.Worksheets.Add(New Excel.Worksheet With {.Name = "Sheet2"})
+        Dim sheetName As String = Nothing, firstCell As String = Nothing, lastCell As String = Nothing
+        PredictorXLManager.SplitRangeReference(sheet, "Sheet2!R2C1:R10C3", sheetName, firstCell, lastCell)
+        Assert.Equal({"Sheet2", "A2", "C10"}, {sheetName, firstCell, lastCell})
     End Sub
 
     <Fact>
