@@ -60,6 +60,7 @@ Partial Public Class PredictorXLRibbon
         Dim frmAbout As New AboutForm
         frmAbout.AssemblyInfoProgect = My.Application.Info
         frmAbout.ShowDialog()
+        frmAbout.Dispose()
     End Sub
 
     Private Sub btnHelp_Click(sender As Object, e As RibbonControlEventArgs) Handles btnHelp.Click
@@ -87,6 +88,8 @@ Partial Public Class PredictorXLRibbon
 
         Dim matchType As EnumCultureMatch = EnumCultureMatch.None
         Dim referenceCulture As CultureInfo = My.Settings.Language
+        ' The saved index is kept only when no folder matches the saved language.
+        _selectedLanguageIndex = My.Settings.LanguageIndex
 
         ' Two-letter folders are listed first, so they take the lower dropdown positions.
         languageList.AddRange(Directory.GetDirectories(StartUpPath, "??")) 'find directories with 2 character language names
@@ -99,14 +102,15 @@ Partial Public Class PredictorXLRibbon
             Try
                 Dim lName As String = Path.GetFileName(ll)
                 Dim thisCulture As CultureInfo = New CultureInfo(lName)
-                ' Items are filled by position and never added, so the dropdown must already hold
-                ' an item for each language folder found. Any extra folder fails here and is
-                ' reported by the catch.
+                ' Items are filled by position; a folder beyond the designer's items gets a new one.
+                If currentIndex = cboxLanguage.Items.Count Then cboxLanguage.Items.Add(Factory.CreateRibbonDropDownItem())
                 cboxLanguage.Items(currentIndex).Label = thisCulture.EnglishName
                 cboxLanguage.Items(currentIndex).Tag = thisCulture
                 If referenceCulture.Equals(thisCulture) Then
                     'perfect match
                     matchType = EnumCultureMatch.Region
+                    bestCultureMatch = matchType
+                    _selectedLanguageIndex = currentIndex
                 Else
                     If thisCulture.TwoLetterISOLanguageName = referenceCulture.TwoLetterISOLanguageName Then
                         If thisCulture.IsNeutralCulture Then
@@ -120,7 +124,7 @@ Partial Public Class PredictorXLRibbon
                         If matchType > bestCultureMatch Then
                             'we have a better match than before
                             bestCultureMatch = matchType
-                            _selectedLanguageIndex = matchIndex
+                            _selectedLanguageIndex = currentIndex
                         End If
                         matchIndex += 1 'another match found, whether it is best one or not, increment counter
                     End If
@@ -132,9 +136,8 @@ Partial Public Class PredictorXLRibbon
                 MsgBox(ex.Message, vbOKOnly, TitleProduct)
             End Try
         Next
-        ' The selection is restored from the saved index, so it only stays right while the folder
-        ' order is the same as when it was saved.
-        cboxLanguage.SelectedItemIndex = My.Settings.LanguageIndex
+        ' The folder that best matches the saved language is selected, wherever it now stands.
+        cboxLanguage.SelectedItemIndex = _selectedLanguageIndex
         ChangeInterfaceLangugae(cboxLanguage.SelectedItem.Tag)
         cboxLanguage.Visible = False
     End Sub

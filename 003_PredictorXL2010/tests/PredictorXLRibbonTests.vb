@@ -13,13 +13,23 @@ Public Class PredictorXLRibbonTests
     End Function
 
     <Fact>
-    Public Sub LoadListsEnglishAndSelectsTheSavedIndex()
+    Public Sub LoadListsEveryLanguageFolderAndSelectsTheSavedLanguage()
         mSettings.Reset()
         Dim ribbon As PredictorXL2010.PredictorXLRibbon = LoadedRibbon()
         Assert.Same(mExcel, MyExcelProperties.MyExcel)
         Assert.Equal("English", ribbon.cboxLanguage.Items(0).Label)
         Assert.Equal(New CultureInfo("en"), ribbon.cboxLanguage.Items(0).Tag)
         Assert.Equal(0, ribbon.cboxLanguage.SelectedItemIndex)
+        Dim folder As String = IO.Path.GetDirectoryName(GetType(PredictorXL2010.ThisAddIn).Assembly.Location)
+        Dim extra As String() = {IO.Path.Combine(folder, "de"), IO.Path.Combine(folder, "fr")}
+        Try
+            Array.ForEach(extra, Sub(f) IO.Directory.CreateDirectory(f))
+            Assert.Empty(Answering(Sub() ribbon = LoadedRibbon(), "OK"))
+            Assert.Equal({"English", "French", "German"}, ribbon.cboxLanguage.Items.Select(Function(i) i.Label).OrderBy(Function(l) l))
+            Assert.Equal(New CultureInfo("en"), ribbon.cboxLanguage.SelectedItem.Tag)
+        Finally
+            Array.ForEach(extra, Sub(f) IO.Directory.Delete(f))
+        End Try
     End Sub
 
     <Fact>
