@@ -93,6 +93,7 @@ Public Class NeuroXLPackageRibbon
 
             .AssemblyInfoProgect = My.Application.Info
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -115,6 +116,8 @@ Public Class NeuroXLPackageRibbon
 
         Dim itemCounter As Integer = 0
         Dim foundCounter As Integer = 0
+        ' The saved index is kept only when no folder matches the saved language.
+        Dim selectedIndex As Integer = My.Settings.LanguageIndex
 
         For Each currentLang As String In listLanguagesPaths
 
@@ -122,12 +125,15 @@ Public Class NeuroXLPackageRibbon
                 Dim langName As String = Path.GetFileName(currentLang)
                 Dim applicationCulture As CultureInfo = New CultureInfo(langName)
 
-                ' Only existing dropdown items are overwritten; the designer creates two.
+                ' Items are filled by position; a folder beyond the designer's two gets a new one.
+                If itemCounter = cboxLanguage.Items.Count Then cboxLanguage.Items.Add(Factory.CreateRibbonDropDownItem())
                 cboxLanguage.Items(itemCounter).Label = applicationCulture.EnglishName
                 cboxLanguage.Items(itemCounter).Tag = applicationCulture
 
                 If currentCulture.Equals(applicationCulture) Then
                     currentMatch = EnumCultureMatch.Region
+                    cultureMatch = currentMatch
+                    selectedIndex = itemCounter
                 Else
                     If applicationCulture.TwoLetterISOLanguageName = currentCulture.TwoLetterISOLanguageName Then
                         If applicationCulture.IsNeutralCulture Then
@@ -136,10 +142,10 @@ Public Class NeuroXLPackageRibbon
                             currentMatch = EnumCultureMatch.Language
                         End If
 
-                        ' Keeps the best partial match seen so far. An exact match sets only
-                        ' currentMatch.
+                        ' Keeps the best partial match seen so far, unless an exact match was found.
                         If currentMatch > cultureMatch Then
                             cultureMatch = currentMatch
+                            selectedIndex = itemCounter
                         End If
 
                         foundCounter += 1
@@ -157,9 +163,8 @@ Public Class NeuroXLPackageRibbon
 
         Next
 
-        ' The selection comes from the saved index, not from the culture match, so it stays
-        ' correct only while the folder set and order are unchanged.
-        cboxLanguage.SelectedItemIndex = My.Settings.LanguageIndex
+        ' The folder that best matches the saved language is selected, wherever it now stands.
+        cboxLanguage.SelectedItemIndex = selectedIndex
 
         LanguageManager.ChangeInterfaceLangugae(cboxLanguage.SelectedItem.Tag)
 
