@@ -95,7 +95,6 @@ Partial Public Class PredictorXLRibbon
         languageList.AddRange(Directory.GetDirectories(StartUpPath, "??")) 'find directories with 2 character language names
         languageList.AddRange(Directory.GetDirectories(StartUpPath, "??-??*")) 'find directories with 2 character language - 2 character region names
 
-        Dim matchIndex As Integer = 0 'index into cboxLanguage
         Dim currentIndex As Integer = 0 'index into languageList
         For Each ll As String In languageList
             'for each file
@@ -126,7 +125,6 @@ Partial Public Class PredictorXLRibbon
                             bestCultureMatch = matchType
                             _selectedLanguageIndex = currentIndex
                         End If
-                        matchIndex += 1 'another match found, whether it is best one or not, increment counter
                     End If
                 End If
                 ' This is only reached when the folder name is a valid culture, so a bad folder
