@@ -243,12 +243,12 @@ Public Class PredictorXLManager
     ''' This is the inverse of FoundWrongAddress, so True means the address resolves.
     ''' </summary>
     Public Shared Function CheckRangeAddress(ByRef FieldRange As String) As Boolean
-        Dim Terminal As Boolean = False
+        Dim Result As Boolean = False
         If FoundWrongAddress(FieldRange) Then
         Else
-            Terminal = True
+            Result = True
         End If
-        Return Terminal
+        Return Result
     End Function
 
     ''' <summary>
@@ -257,7 +257,7 @@ Public Class PredictorXLManager
     ''' offending cell, in row-major order.
     ''' </summary>
     Public Shared Function CheckNumericData(ByRef InputRange As String) As Boolean
-        Dim Terminal As Boolean = False
+        Dim Result As Boolean = False
         Try
             Dim i, j As Integer
             ErrorNotNumerickAddress = Nothing
@@ -277,21 +277,21 @@ Public Class PredictorXLManager
                         End If
                     Next j
                 Next i
-                Terminal = True 'proverca oshibki
+                Result = True 'proverca oshibki
             Else
 
                 If Not IsNumeric(Values) Then
                     ErrorNotNumerickAddress = InputRange
                     Exit Function
                 Else
-                    Terminal = True
+                    Result = True
                 End If
             End If
 
         Catch ex As Exception
-            Terminal = False
+            Result = False
         End Try
-        Return Terminal
+        Return Result
     End Function
 
     ''' <summary>
@@ -360,7 +360,7 @@ Public Class PredictorXLManager
             If Len(FieldRange) = 0 Then
                 Exit Function
             End If
-            Dim INF1 As Excel.Range = MyExcelProperties.MyExcel.Range(FieldRange)
+            Dim ResolvedRange As Excel.Range = MyExcelProperties.MyExcel.Range(FieldRange)
 
             FoundWrongAddress = False
         Catch ex As Exception
@@ -434,24 +434,23 @@ L0:
         ' this call.
         ErrorDescriptorRange2ArraySingle = Nothing
 
-        Dim j1 As Long
-        Dim i1 As Long
-        ' Despite the names, NRow holds the column bound and NCol holds the row bound.
-        Dim NRow As Long = rng.Columns.Count - 1
-        Dim NCol As Long = rng.Rows.Count - 1
-        Dim DoubleArray(NCol, NRow) As Single
-        For i1 = 0 To NRow
-            For j1 = 0 To NCol
-                If IsNumeric((rng)(j1 + 1, i1 + 1)) Then ' Проверка данных
-                    DoubleArray(j1, i1) = CSng((rng)(j1 + 1, i1 + 1))
+        Dim Row As Long
+        Dim Column As Long
+        Dim LastColumn As Long = rng.Columns.Count - 1
+        Dim LastRow As Long = rng.Rows.Count - 1
+        Dim SingleArray(LastRow, LastColumn) As Single
+        For Column = 0 To LastColumn
+            For Row = 0 To LastRow
+                If IsNumeric((rng)(Row + 1, Column + 1)) Then ' Проверка данных
+                    SingleArray(Row, Column) = CSng((rng)(Row + 1, Column + 1))
                 Else
                     ErrorDescriptorRange2ArraySingle = GetStringLanguageElement(78, "The field entered contains invalid datatypes!") 'Vvedennoe pole soderzhit nedopustimye tipy dannyh!
                     Range2ArraySingle = Nothing
                     Exit Function
                 End If
-            Next j1
-        Next i1
-        Range2ArraySingle = DoubleArray
+            Next Row
+        Next Column
+        Range2ArraySingle = SingleArray
     End Function
     ''' <summary>
     ''' A semicolon wins when both separators appear, and ";" is also the result when neither does.
@@ -477,32 +476,30 @@ L0:
     ''' changes. Otherwise the result is 0. Without the top-and-bottom flag only OutputRange is
     ''' rewritten.
     ''' </summary>
-    Public Shared Function AlignRange(ByRef InputRange As String, ByRef OutputRange As String, Optional ByVal TopsButtoms As Boolean = False) As Integer
-        Dim ln As Long
-        Dim StrInI As String = Nothing
-        Dim StrOutI As String
-        Dim StrOutIntoI As String
+    Public Shared Function AlignRange(ByRef InputRange As String, ByRef OutputRange As String, Optional ByVal AlignTops As Boolean = False) As Integer
+        Dim LastRow As Long
+        Dim InputSheet As String = Nothing
+        Dim OutputFirstCell As String
+        Dim InputLastCell As String
         Dim RowsInput, RowInput, ColumnInput As Long
-        Dim StrInput, StrOutput As String
-        Dim StrInpIntoI As String = Nothing
-        Dim StrInputI, StrOutputI As String
+        Dim InputQuote, OutputQuote As String
+        Dim OutputSheet As String = Nothing
+        Dim OutputLastCell, InputFirstCell As String
         Dim RowsOutput, RowOutput, ColumnOutput As Long
 
-        StrOutputI = Nothing : StrOutI = Nothing : StrOutIntoI = Nothing : StrInputI = Nothing
+        InputFirstCell = Nothing : OutputFirstCell = Nothing : InputLastCell = Nothing : OutputLastCell = Nothing
         AlignRange = 0
         If MyExcelProperties.MyExcel.Range(InputRange).Areas.Count > 1 Or MyExcelProperties.MyExcel.Range(OutputRange).Areas.Count > 1 Then
             AlignRange = 1
             Exit Function
         Else
-            ' After this call StrInI holds the input sheet name, StrOutputI its first cell and
-            ' StrOutIntoI its last cell.
-            SplitRangeReference(MyExcelProperties.MyExcel, InputRange, StrInI, StrOutputI, StrOutIntoI)
+            SplitRangeReference(MyExcelProperties.MyExcel, InputRange, InputSheet, InputFirstCell, InputLastCell)
 
 
-            StrInput = Nothing
+            InputQuote = Nothing
             ' SplitRangeReference strips apostrophes from the sheet name, so they are put back
             ' when the new address is built for a quoted sheet.
-            If InStr(1, InputRange, "'", CompareMethod.Text) > 0 Then StrInput = "'"
+            If InStr(1, InputRange, "'", CompareMethod.Text) > 0 Then InputQuote = "'"
             Dim StrAddress, StrNewInput, StrNewOutput As String
             With MyExcelProperties.MyExcel.Range(InputRange)
                 RowsInput = .Rows.Count
@@ -510,12 +507,10 @@ L0:
                 ColumnInput = .Columns.Count
             End With
 
-            ' For the output range, StrInpIntoI receives the sheet name, StrOutI the first cell
-            ' and StrInputI the last cell.
-            SplitRangeReference(MyExcelProperties.MyExcel, OutputRange, StrInpIntoI, StrOutI, StrInputI)
+            SplitRangeReference(MyExcelProperties.MyExcel, OutputRange, OutputSheet, OutputFirstCell, OutputLastCell)
 
-            StrOutput = Nothing
-            If InStr(1, OutputRange, "'", CompareMethod.Text) > 0 Then StrOutput = "'"
+            OutputQuote = Nothing
+            If InStr(1, OutputRange, "'", CompareMethod.Text) > 0 Then OutputQuote = "'"
             With MyExcelProperties.MyExcel.Range(OutputRange)
                 RowsOutput = .Rows.Count
                 RowOutput = .Row
@@ -523,44 +518,44 @@ L0:
             End With
 
             With MyExcelProperties.MyExcel
-                If TopsButtoms Then
-                    ' ln becomes the last row reached by either range. Both ranges are then
-                    ' stretched to run from the higher first row down to ln. Input rows 2 to 10
-                    ' and output rows 5 to 8 give ln = 10, and both become rows 2 to 10.
+                If AlignTops Then
+                    ' LastRow becomes the last row reached by either range. Both ranges are then
+                    ' stretched to run from the higher first row down to LastRow. Input rows 2 to
+                    ' 10 and output rows 5 to 8 give LastRow = 10, and both become rows 2 to 10.
                     If RowInput + RowsInput < RowOutput + RowsOutput Then
-                        ln = RowOutput + RowsOutput - 1
+                        LastRow = RowOutput + RowsOutput - 1
                     Else
-                        ln = RowInput + RowsInput - 1
+                        LastRow = RowInput + RowsInput - 1
                     End If
                     If RowInput < RowOutput Then
                         ' Cells with a row index of zero or less counts upward from the output's
                         ' first cell. Index 2 - 5 + 1 = -2 lands on row 2.
-                        StrAddress = .Range(StrOutI).Cells(0 - RowOutput + RowInput + 1, 1).Resize(ln - RowInput + 1, ColumnOutput).Address(False, False) ' od out v in  s vrezkoy konez
-                        StrNewOutput = StrOutput & StrInpIntoI & StrOutput & "!" & StrAddress
-                        StrAddress = .Range(StrOutputI).Cells(1, 1).Resize(ln - RowInput + 1, ColumnInput).Address(False, False) 'Dobavit v input  do instshud
-                        StrNewInput = StrInput & StrInI & StrInput & "!" & StrAddress
+                        StrAddress = .Range(OutputFirstCell).Cells(0 - RowOutput + RowInput + 1, 1).Resize(LastRow - RowInput + 1, ColumnOutput).Address(False, False) ' od out v in  s vrezkoy konez
+                        StrNewOutput = OutputQuote & OutputSheet & OutputQuote & "!" & StrAddress
+                        StrAddress = .Range(InputFirstCell).Cells(1, 1).Resize(LastRow - RowInput + 1, ColumnInput).Address(False, False) 'Dobavit v input  do instshud
+                        StrNewInput = InputQuote & InputSheet & InputQuote & "!" & StrAddress
                     ElseIf RowInput > RowOutput Then
-                        StrAddress = .Range(StrOutputI).Cells(0 - RowInput + RowOutput + 1, 1).Resize(ln - RowOutput + 1, ColumnInput).Address(False, False) 'Obrezku vnachale input
-                        StrNewInput = StrInput & StrInI & StrInput & "!" & StrAddress
-                        StrAddress = .Range(StrOutI).Cells(1, 1).Resize(ln - RowOutput + 1, ColumnOutput).Address(False, False)
-                        StrNewOutput = StrOutput & StrInpIntoI & StrOutput & "!" & StrAddress
+                        StrAddress = .Range(InputFirstCell).Cells(0 - RowInput + RowOutput + 1, 1).Resize(LastRow - RowOutput + 1, ColumnInput).Address(False, False) 'Obrezku vnachale input
+                        StrNewInput = InputQuote & InputSheet & InputQuote & "!" & StrAddress
+                        StrAddress = .Range(OutputFirstCell).Cells(1, 1).Resize(LastRow - RowOutput + 1, ColumnOutput).Address(False, False)
+                        StrNewOutput = OutputQuote & OutputSheet & OutputQuote & "!" & StrAddress
                     Else
-                        StrAddress = .Range(StrOutputI).Cells(1, 1).Resize(ln - RowOutput + 1, ColumnInput).Address(False, False)
-                        StrNewInput = StrInput & StrInI & StrInput & "!" & StrAddress
-                        StrAddress = .Range(StrOutI).Cells(1, 1).Resize(ln - RowOutput + 1, ColumnOutput).Address(False, False)
-                        StrNewOutput = StrOutput & StrInpIntoI & StrOutput & "!" & StrAddress
+                        StrAddress = .Range(InputFirstCell).Cells(1, 1).Resize(LastRow - RowOutput + 1, ColumnInput).Address(False, False)
+                        StrNewInput = InputQuote & InputSheet & InputQuote & "!" & StrAddress
+                        StrAddress = .Range(OutputFirstCell).Cells(1, 1).Resize(LastRow - RowOutput + 1, ColumnOutput).Address(False, False)
+                        StrNewOutput = OutputQuote & OutputSheet & OutputQuote & "!" & StrAddress
                     End If
                     OutputRange = StrNewOutput
                     InputRange = StrNewInput
                 Else
                     ' The output keeps its top-left cell and column count and takes the input's
                     ' row count. With an input of 9 rows, C5:D7 becomes C5:D13.
-                    If Len(StrInputI) > 0 Then
-                        StrAddress = .Range(StrOutI & ":" & StrInputI).Resize(RowsInput, ColumnOutput).Address(False, False)
+                    If Len(OutputLastCell) > 0 Then
+                        StrAddress = .Range(OutputFirstCell & ":" & OutputLastCell).Resize(RowsInput, ColumnOutput).Address(False, False)
                     Else
-                        StrAddress = .Range(StrOutI).Resize(RowsInput, ColumnOutput).Address(False, False)
+                        StrAddress = .Range(OutputFirstCell).Resize(RowsInput, ColumnOutput).Address(False, False)
                     End If
-                    StrNewOutput = StrOutput & StrInpIntoI & StrOutput & "!" & StrAddress
+                    StrNewOutput = OutputQuote & OutputSheet & OutputQuote & "!" & StrAddress
                 End If
                 ' This assignment runs for both branches.
                 OutputRange = StrNewOutput
