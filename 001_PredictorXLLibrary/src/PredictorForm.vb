@@ -214,7 +214,7 @@ Public Class PredictorForm
     ''' only when closing goes ahead.
     ''' </summary>
     Private Sub PredictorForm_Closing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Me.PredictorForm_Closing(e)
+        Me.CheckForSave(e)
         If e.Cancel = False Then
             ReleaseEvents()
             ReleasePredictorEvents()
@@ -229,7 +229,7 @@ Public Class PredictorForm
     ''' </summary>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub PredictorForm_Closing(ByRef e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub CheckForSave(ByRef e As System.Windows.Forms.FormClosingEventArgs)
 
         ' The prompt appears only for a network trained in this session, and only while the user
         ' has not turned it off through DoNotShowMessage.
@@ -248,7 +248,7 @@ Public Class PredictorForm
                 Case Windows.Forms.DialogResult.Yes
                     ' Closing goes ahead only when the file was actually saved. A cancelled or
                     ' failed save keeps the form open.
-                    Select Case ButtonSave_Click()
+                    Select Case SaveNetworkBeforeClosing()
                         Case Windows.Forms.DialogResult.OK
                             e.Cancel = False
                         Case Else
@@ -886,27 +886,27 @@ Public Class PredictorForm
     ''' <remarks></remarks>
     Private Sub DrawPredictorChart(ByRef zgPredictorChart As ZedGraphControl, ByVal ShowVisualBoxes As Boolean)
         ' Get a reference to the GraphPane
-        Dim graphSlot As GraphPane
+        Dim myPane As GraphPane
         ' This sets only the styling and the symbol type used for curves added later. Curves
         ' already on the chart are not redrawn.
-        graphSlot = zgPredictorChart.GraphPane
-        graphSlot.Legend.FontSpec.Size = 20
+        myPane = zgPredictorChart.GraphPane
+        myPane.Legend.FontSpec.Size = 20
         'set Title
-        graphSlot.Title.IsVisible = False
+        myPane.Title.IsVisible = False
         'set Axis text
-        graphSlot.XAxis.Title.IsVisible = False
-        graphSlot.YAxis.Title.IsVisible = False
+        myPane.XAxis.Title.IsVisible = False
+        myPane.YAxis.Title.IsVisible = False
         'set Axis values
-        graphSlot.XAxis.Scale.FontSpec.Size = 20
-        graphSlot.YAxis.Scale.FontSpec.Size = 20
+        myPane.XAxis.Scale.FontSpec.Size = 20
+        myPane.YAxis.Scale.FontSpec.Size = 20
         'set background color
-        graphSlot.Chart.Fill.Color = Color.NavajoWhite
+        myPane.Chart.Fill.Color = Color.NavajoWhite
         'set ChartBorder color
-        graphSlot.Chart.Border.Color = Color.Gray
+        myPane.Chart.Border.Color = Color.Gray
 
-        graphSlot.YAxis.Scale.FontSpec.FontColor = Color.Gray
-        graphSlot.XAxis.Scale.FontSpec.FontColor = Color.Gray
-        graphSlot.Legend.Border.Color = Color.Gray
+        myPane.YAxis.Scale.FontSpec.FontColor = Color.Gray
+        myPane.XAxis.Scale.FontSpec.FontColor = Color.Gray
+        myPane.Legend.Border.Color = Color.Gray
         If ShowVisualBoxes Then
             mChartSymboltype = SymbolType.TriangleDown
         Else
@@ -923,20 +923,20 @@ Public Class PredictorForm
     Private Sub DrawPredictorChart(ByRef zgPredictorChart As ZedGraphControl, ByRef OutputsTraningValue(,) As Double)
         Dim list1 As PointPairList
         Dim Myline As LineItem
-        Dim graphY As GraphPane = zgPredictorChart.GraphPane
+        Dim myPane As GraphPane = zgPredictorChart.GraphPane
         list1 = New PointPairList()
         ' X is the row index. When there are several output columns, each row adds one point per
         ' column at the same X, all in one curve.
         For graphX As Integer = LBound(OutputsTraningValue, 1) To UBound(OutputsTraningValue, 1)
-            For graphsymbole As Integer = LBound(OutputsTraningValue, 2) To UBound(OutputsTraningValue, 2)
+            For column As Integer = LBound(OutputsTraningValue, 2) To UBound(OutputsTraningValue, 2)
                 'set x,y values
-                list1.Add(graphX, OutputsTraningValue(graphX, graphsymbole))
+                list1.Add(graphX, OutputsTraningValue(graphX, column))
             Next
         Next
 
-        graphY.CurveList.Clear()
+        myPane.CurveList.Clear()
         ' Add a curve to graph
-        Myline = graphY.AddCurve(ml.ml_string(74, ""), list1, Color.CornflowerBlue, mChartSymboltype)
+        Myline = myPane.AddCurve(ml.ml_string(74, ""), list1, Color.CornflowerBlue, mChartSymboltype)
         'Set line width
         Myline.Line.Width = 2
         'Set symbole size
@@ -955,25 +955,25 @@ Public Class PredictorForm
     Private Sub DrawPredictedChart(ByRef zgPredictorChart As ZedGraphControl, ByRef outputsPredict(,) As Double)
         Dim list1 As PointPairList
         Dim Myline As LineItem
-        Dim graphY As GraphPane = zgPredictorChart.GraphPane
+        Dim myPane As GraphPane = zgPredictorChart.GraphPane
         list1 = New PointPairList()
         For graphX As Integer = LBound(outputsPredict, 1) To UBound(outputsPredict, 1)
-            For graphsymbole As Integer = LBound(outputsPredict, 2) To UBound(outputsPredict, 2)
+            For column As Integer = LBound(outputsPredict, 2) To UBound(outputsPredict, 2)
                 'set x,y values
-                list1.Add(graphX, outputsPredict(graphX, graphsymbole))
+                list1.Add(graphX, outputsPredict(graphX, column))
             Next
         Next
         ' Fewer than two curves means the predicted curve is not there yet. After that, index 1 is
         ' the predicted curve and only its points are replaced.
-        If graphY.CurveList.Count < 2 Then
-            Myline = graphY.AddCurve(ml.ml_string(75, ""), list1, Color.ForestGreen, mChartSymboltype)
+        If myPane.CurveList.Count < 2 Then
+            Myline = myPane.AddCurve(ml.ml_string(75, ""), list1, Color.ForestGreen, mChartSymboltype)
             'Set line width
             Myline.Line.Width = 2
             'Set symbole size
             Myline.Symbol.Size = 10
         Else
             ' Replace the current data
-            graphY.CurveList(1).Points = list1
+            myPane.CurveList(1).Points = list1
         End If
         ' Draw the chart
         zgPredictorChart.AxisChange()
@@ -1080,14 +1080,14 @@ Public Class PredictorForm
     Private Function ParameterNetwork() As Object
         Dim Result As Object
         Dim Outputs, Inputs As String
-        Dim FullName, FullNameNet As String
+        Dim SheetName, WorkbookFullName As String
         ' The active workbook path and sheet name are recorded at save time, not at training time.
         ' The local reference is dropped right away.
         Dim WorkBook As Microsoft.Office.Interop.Excel.Workbook = MyExcelProperties.MyExcel.ActiveWorkbook
-        FullNameNet = WorkBook.FullName
-        FullName = WorkBook.ActiveSheet.Name.ToString
+        WorkbookFullName = WorkBook.FullName
+        SheetName = WorkBook.ActiveSheet.Name.ToString
         WorkBook = Nothing
-        Dim ResultLine As String = "" & FullNameNet & "" & "" & FullName & "" & ""
+        Dim ResultLine As String = "" & WorkbookFullName & "" & "" & SheetName & "" & ""
         Inputs = RefEditTrainingInputs.RefEditValue.ToString()
         Dim ResultLineInput As String = ResultLine & PredictorXLManager.RangeColumnsCount(Inputs) & "" & "" &
                          RefEditTrainingInputs.RefEditValue.ToString() & "" & ""
@@ -1111,7 +1111,7 @@ Public Class PredictorForm
     ''' Save network before closing
     ''' </summary>
     ''' <remarks></remarks>
-    Private Function ButtonSave_Click() As DialogResult
+    Private Function SaveNetworkBeforeClosing() As DialogResult
         ' Used only by the close prompt. It returns OK only after a successful save. Cancel or an
         ' exception returns None, which keeps the form open. Unlike SaveNetwork, it leaves
         ' ParameterNetwork and the label untouched.
