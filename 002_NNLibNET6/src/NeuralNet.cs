@@ -32,9 +32,9 @@ namespace NN_Lib_NET6
         /// </summary>
         public bool SetThrowExceptionOnError(bool throwException) 
         {
-            bool s = ThrowExceptionOnError;
+            bool previous = ThrowExceptionOnError;
             ThrowExceptionOnError = throwException;
-            return s;
+            return previous;
         }
 
         public int GetNumberOfLayers() 
@@ -82,13 +82,13 @@ namespace NN_Lib_NET6
             return SetSigmoidFuncs(newSigmoidFuncs, layerIndex, neuronIndex, false);
         }
         /// <summary>
-        /// mh() runs only when disposing is true; the false path does nothing here.
+        /// FreeMemory() runs only when disposing is true; the false path does nothing here.
         /// </summary>
         protected virtual void Dispose(bool disposing) 
         {
             if (disposing) 
             {
-                mh();
+                FreeMemory();
             }
         }
 

@@ -67,7 +67,7 @@ namespace NN_Lib_NET6
         /// <summary>
         /// Frees every block the net holds.
         /// </summary>
-        protected unsafe void mh()
+        protected unsafe void FreeMemory()
         {
             FreeLayers();
             Free(ExportBuffer);
@@ -83,9 +83,9 @@ namespace NN_Lib_NET6
 
         public unsafe int SetRowWidth(int width)
         {
-            int s = pVARS->rowWidth;
+            int previous = pVARS->rowWidth;
             pVARS->rowWidth = width;
-            return s;
+            return previous;
         }
 
         public unsafe void SetLearningRate(double learningRate)
