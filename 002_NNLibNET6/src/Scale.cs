@@ -34,39 +34,37 @@ namespace NN_Lib_NET6
         /// </summary>
         public static bool GetScaleRange(double[] Values, ref double minRangeValue, ref double maxRangeValue) 
         {
-            uint Length = (uint)Values.Length;
-            if (Length < 1) 
+            int length = Values.Length;
+            if (length < 1) 
             {
                 return false;
             }
 
             double maxValue = Values[0];
             double minValue = Values[0];
-            double maxValue2 = maxValue;
-            double minValue2 = minValue;
-            for (uint i = 0; i < Length; i++) 
+            for (int i = 0; i < length; i++) 
             {
-                double num = Values[i];
-                if (num > maxValue2) 
+                double value = Values[i];
+                if (value > maxValue) 
                 {
-                    maxValue2 = num;
+                    maxValue = value;
                 }
 
-                if (num < minValue2) 
+                if (value < minValue) 
                 {
-                    minValue2 = num;
+                    minValue = value;
                 }
             }
 
-            minRangeValue = minValue2;
-            maxRangeValue = maxValue2;
+            minRangeValue = minValue;
+            maxRangeValue = maxValue;
             return true;
         }
 
         public static bool ScaleArray(double[] Values, double minDestRangeValue, double maxDestRangeValue) 
         {
-            double minRangeValue = default(double);
-            double maxRangeValue = default(double);
+            double minRangeValue = 0;
+            double maxRangeValue = 0;
             // The range is taken from the array itself, so all finite values pass the range check
             // in the overload.
             if (!GetScaleRange(Values, ref minRangeValue, ref maxRangeValue)) 
@@ -79,15 +77,15 @@ namespace NN_Lib_NET6
 
         public static bool ScaleArray(double[] Values, double minSrcRangeValue, double maxSrcRangeValue, double minDestRangeValue, double maxDestRangeValue) 
         {
-            uint Length = (uint)Values.Length;
-            double num;
-            uint i;
+            int length = Values.Length;
+            double srcRange;
+            int i;
             // Degenerate ranges fill the whole array with the destination minimum without checking
             // values against the source range, unlike ScaleValue, which returns out-of-range
             // values unchanged.
             if (minDestRangeValue == maxDestRangeValue) 
             {
-                for (i = 0; i < Length; i++) 
+                for (i = 0; i < length; i++) 
                 {
                     Values[i] = minDestRangeValue;
                 }
@@ -98,7 +96,7 @@ namespace NN_Lib_NET6
             {
                 if (minSrcRangeValue == maxSrcRangeValue) 
                 {
-                    for (i = 0; i < Length; i++) 
+                    for (i = 0; i < length; i++) 
                     {
                         Values[i] = minDestRangeValue;
                     }
@@ -106,22 +104,20 @@ namespace NN_Lib_NET6
                     return true;
                 }
 
-                num = maxSrcRangeValue - minSrcRangeValue;
+                srcRange = maxSrcRangeValue - minSrcRangeValue;
             }
 
-            double[] values = Values;
             int id = 0;
-            foreach (double num2 in values) 
+            foreach (double value in Values) 
             {
-                double num3 = num2;
                 // Stops at the first value outside the source range and returns false; elements
                 // before it have already been rescaled in place.
-                if (!((minSrcRangeValue <= num3) && (num3 <= maxSrcRangeValue))) 
+                if (!((minSrcRangeValue <= value) && (value <= maxSrcRangeValue))) 
                 {
                     return false;
                 }
 
-                Values[id++] = (((num3 - minSrcRangeValue) / num) * (maxDestRangeValue - minDestRangeValue)) + minDestRangeValue;
+                Values[id++] = (((value - minSrcRangeValue) / srcRange) * (maxDestRangeValue - minDestRangeValue)) + minDestRangeValue;
             }
 
             return true;
